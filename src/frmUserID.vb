@@ -1,0 +1,3 @@
+Public Class frmUserID
+
+End Class
