@@ -64,16 +64,16 @@ Public Class OTWebServiceStandIn
         Dim bSignedIn As Boolean = mcolAccounts.TryGetValue(sID, asAccount) AndAlso asAccount(1) = oCall.Element(NS + "sNirvanaPW").Value
         Dim oAnswer As New XElement(NS + (oCall.Name.LocalName & "Response"))
 
-        If Not bSignedIn AndAlso oCall.Name <> NS + "GetRegList" Then
-            oContext.Response.StatusCode = 500
-            oAnswer = <soap:Fault xmlns:soap="http://schemas.xmlsoap.org/soap/envelope/"><faultcode>soap:Client</faultcode><faultstring>Unknown ID or wrong password</faultstring></soap:Fault>
-        ElseIf oCall.Name = NS + "GetRegList" Then
+        If oCall.Name = NS + "GetRegList" Then
             ' An unknown ID or wrong password gets no item codes at all.
             Dim anItemCodes() As Integer = Nothing
             If bSignedIn Then
                 mcolItemCodes.TryGetValue(sID, anItemCodes)
                 oAnswer.Add(New XElement(NS + "anItemCodes", From nCode In If(anItemCodes, {}) Select New XElement(NS + "int", nCode)))
             End If
+        ElseIf Not bSignedIn Then
+            oContext.Response.StatusCode = 500
+            oAnswer = <soap:Fault xmlns:soap="http://schemas.xmlsoap.org/soap/envelope/"><faultcode>soap:Client</faultcode><faultstring>Unknown ID or wrong password</faultstring></soap:Fault>
         ElseIf oCall.Name = NS + "GetCustInfo" Then
             oAnswer.Add(New XElement(NS + "sName", asAccount(2)), New XElement(NS + "asCDKeys"))
         ElseIf oCall.Name = NS + "CurrentClubMember" Then
